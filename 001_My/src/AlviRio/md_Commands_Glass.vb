@@ -25,27 +25,27 @@ Public Class md_Commands_Glass
     Public Shared Sub cmdSheetSetRenumberSetup()
         Dim pso As New PromptStringOptions(StringTable.GetText28())
         pso.AllowSpaces = True
-        pso.DefaultValue = My.Settings.TotalSheets
+        pso.DefaultValue = Global.My.Settings.TotalSheets
         Dim ed = Commons1.ThisEditor
         Dim pr = ed.GetString(pso)
         ' Status None leaves the stored setting unchanged. Any other non-OK status ends the
         ' command before Save, though an earlier OK answer stays in memory for this session.
         If pr.Status = PromptStatus.OK Then
-            My.Settings.TotalSheets = pr.StringResult
+            Global.My.Settings.TotalSheets = pr.StringResult
         ElseIf pr.Status <> PromptStatus.None Then
             Return
         End If
         ' Reuses the same options, so AllowSpaces stays True.
         pso.Message = StringTable.GetText29()
-        pso.DefaultValue = My.Settings.SheetNumber
+        pso.DefaultValue = Global.My.Settings.SheetNumber
         pr = ed.GetString(pso)
         If pr.Status = PromptStatus.OK Then
-            My.Settings.SheetNumber = pr.StringResult
+            Global.My.Settings.SheetNumber = pr.StringResult
         ElseIf pr.Status <> PromptStatus.None Then
             Return
         End If
         ' Persists both user-scoped settings, including ones left unchanged.
-        My.Settings.Save()
+        Global.My.Settings.Save()
     End Sub
 
     <CommandMethod("JTBWPLUGINS", "SheetSetRenumber", CommandFlags.Modal)> _
@@ -56,7 +56,7 @@ Public Class md_Commands_Glass
             MessageBox.Show(StringTable.GetText30(), StringTable.GetText31(), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Return
         End If
-        Dim ls As License = StartUp_Class_1.aw
+        Dim ls As License = StartUp_Class_1.License
         Dim quiet As Boolean = False
         Dim daysLeft As Integer = 0
         If ls.CheckLicenseOrTrial(quiet, daysLeft, False) <> LicenseActivatedLevel Then
@@ -104,13 +104,13 @@ Public Class md_Commands_Glass
 
                 Dim totalSheets As Integer = sheetSetDoc.SheetsCount()
                 ed.WriteMessage(StringTable.GetText41() & totalSheets.ToString())
-                ed.WriteMessage(StringTable.GetText42() & My.Settings.TotalSheets)
+                ed.WriteMessage(StringTable.GetText42() & Global.My.Settings.TotalSheets)
                 Dim bUpdated As Boolean = False
                 For Each cp As AutoCAD_SheetSet.CustomProp In sheetSetDoc.SheetSetCustomProps.Values
                     ' The setting is used as a Like pattern, so wildcard characters in it match.
                     ' Upper-casing both sides makes the match case-insensitive. Only the first
                     ' matching property is updated.
-                    If (cp.propName.ToUpper Like My.Settings.TotalSheets.ToUpper) Then
+                    If (cp.propName.ToUpper Like Global.My.Settings.TotalSheets.ToUpper) Then
                         cp.propValue = totalSheets.ToString()
                         ed.WriteMessage(StringTable.GetText43() & cp.propName)
                         bUpdated = True
@@ -122,7 +122,7 @@ Public Class md_Commands_Glass
                 ' With zero sheets, numbering is skipped, but the count property is still set and
                 ' saved.
                 If totalSheets > 0 Then
-                    ed.WriteMessage(StringTable.GetText46() & My.Settings.SheetNumber)
+                    ed.WriteMessage(StringTable.GetText46() & Global.My.Settings.SheetNumber)
                     Dim iSheetNumber As Integer = 0
                     ' Numbers follow the enumeration order of AllItems. Items that are not sheets
                     ' do not use up a number.
@@ -133,7 +133,7 @@ Public Class md_Commands_Glass
                             ed.WriteMessage(StringTable.GetText47() & sht2.Title & StringTable.GetText48())
                             bUpdated = False
                             For Each cp As AutoCAD_SheetSet.CustomProp In sht2.SheetCustomProps.Values
-                                If (cp.propName.ToUpper Like My.Settings.SheetNumber.ToUpper) Then
+                                If (cp.propName.ToUpper Like Global.My.Settings.SheetNumber.ToUpper) Then
                                     cp.propValue = iSheetNumber.ToString()
                                     ed.WriteMessage(cp.propName & StringTable.GetText49() & iSheetNumber.ToString())
                                     bUpdated = True
@@ -145,7 +145,7 @@ Public Class md_Commands_Glass
                                 ' Used only when no custom property matched. The setting is
                                 ' upper-cased, so a Case label containing lower-case letters can
                                 ' never match.
-                                Select Case My.Settings.SheetNumber.ToUpper()
+                                Select Case Global.My.Settings.SheetNumber.ToUpper()
                                     Case StringTable.GetText51(), StringTable.GetText52() : bUpdated = True : sht2.Number = iSheetNumber.ToString()
                                     Case StringTable.GetText53() : bUpdated = True : sht2.Title = iSheetNumber.ToString()
                                     Case StringTable.GetText54() : bUpdated = True : sht2.Description = iSheetNumber.ToString()
@@ -153,7 +153,7 @@ Public Class md_Commands_Glass
                                     Case StringTable.GetText56() : bUpdated = True : sht2.Category = iSheetNumber.ToString()
                                     Case StringTable.GetText57() : bUpdated = True : sht2.Revision = iSheetNumber.ToString()
                                 End Select
-                                If bUpdated Then ed.WriteMessage(StringTable.GetText58() & My.Settings.SheetNumber & StringTable.GetText49() & iSheetNumber.ToString())
+                                If bUpdated Then ed.WriteMessage(StringTable.GetText58() & Global.My.Settings.SheetNumber & StringTable.GetText49() & iSheetNumber.ToString())
                             End If
                             If bUpdated = False Then ed.WriteMessage(StringTable.GetText59())
                         End If
@@ -187,7 +187,7 @@ Public Class md_Commands_Glass
         ' one replacement to handle logfile usage and messagebox usage.
         Commons1.ThisEditor().WriteMessage(StringTable.GetText47() & Msg)
         If logonly Then Exit Sub
-        MessageBox.Show(Msg, My.Application.Info.ProductName)
+        MessageBox.Show(Msg, Global.My.Application.Info.ProductName)
     End Sub
 End Class
 End Namespace
