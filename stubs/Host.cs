@@ -102,12 +102,10 @@ namespace CadHost
     /// <summary>The command attribute of either API name: a command is registered by its global name.</summary>
     public abstract class CommandMethod : Attribute
     {
-        public string GroupName { get; }
         public string GlobalName { get; }
 
         protected CommandMethod(string group, string globalName)
         {
-            GroupName = group;
             GlobalName = globalName;
         }
     }
