@@ -35,8 +35,9 @@ namespace CadHost
             string line;
             while ((line = Ask("\nCommand: ")) != null)
             {
-                if (line.Trim().Length == 0) continue;
-                try { Run(line.Trim()); }
+                line = line.Trim();
+                if (line.Length == 0) continue;
+                try { Run(line); }
                 catch (Exception e) { Out.WriteLine("\n" + e.GetType().Name + ": " + e.Message); }
             }
             Terminate();
