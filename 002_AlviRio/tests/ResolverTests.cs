@@ -45,9 +45,11 @@ namespace AlviRio.Tests
         public void Finds_a_dll_in_a_folder_named_by_DLL_Folders_txt()
         {
             var name = MakeDll("ProbeListed" + Guid.NewGuid().ToString("n"));
+            var second = MakeDll("ProbeListed" + Guid.NewGuid().ToString("n"));
             LoadSharedDlls.Patch(AppDomain.CurrentDomain, typeof(ResolverTests).Assembly);
             File.WriteAllText(foldersFile, "/nonexistent\n" + folder + "\n");
             Assert.Equal(folder, Path.GetDirectoryName(Assembly.Load(name).Location));
+            Assert.Equal(folder, Path.GetDirectoryName(Assembly.Load(second).Location));
         }
 
         [Fact]

@@ -149,9 +149,9 @@ namespace Support
                     {
                         try
                         {
-                            // The file is opened for read and write although it is only read. The
-                            // stream is never disposed, so it stays open until finalization.
-                            var fline_fs = new System.IO.FileStream(folder_line_file, System.IO.FileMode.Open, System.IO.FileAccess.ReadWrite);
+                            // The file is opened for reading only, so later lookups can open it
+                            // again. The stream is never disposed, so it stays open until finalization.
+                            var fline_fs = new System.IO.FileStream(folder_line_file, System.IO.FileMode.Open, System.IO.FileAccess.Read);
                             var dline_fsr = new System.IO.StreamReader(fline_fs);
                             var fline_paths_lst = new System.Collections.Generic.List<string>();
                             while (!dline_fsr.EndOfStream)
