@@ -107,9 +107,8 @@ namespace Support
 
             // Get DLL name ex: AcDbMgd
             var new_name_version_pos = e.Name.IndexOf(",");
-            // Assumes that e.Name contains a comma, as in "Name, Version=...". A bare name gives
-            // an index of -1, Substring throws, and the exception escapes the handler.
-            var requested_name = e.Name.Substring(startIndex: 0, length: new_name_version_pos);
+            // The name ends at the first comma, as in "Name, Version=...". A bare name is taken whole.
+            var requested_name = new_name_version_pos < 0 ? e.Name : e.Name.Substring(startIndex: 0, length: new_name_version_pos);
 
             System.Reflection.Assembly new_assembly;
 
@@ -150,7 +149,7 @@ namespace Support
                         try
                         {
                             // The file is opened for reading only, so later lookups can open it
-                            // again. The stream is never disposed, so it stays open until finalization.
+                            // again. The reader closes it once the lines have been read.
                             var fline_fs = new System.IO.FileStream(folder_line_file, System.IO.FileMode.Open, System.IO.FileAccess.Read);
                             var dline_fsr = new System.IO.StreamReader(fline_fs);
                             var fline_paths_lst = new System.Collections.Generic.List<string>();
@@ -188,6 +187,7 @@ namespace Support
                                     ProjectData.ClearProjectError();
                                 }
                             }
+                            dline_fsr.Close();
                         }
                         catch (System.Exception ex)
                         {
