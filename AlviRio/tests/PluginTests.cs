@@ -14,7 +14,7 @@ namespace AlviRio.Tests
 
         static Plugin()
         {
-            Banner = Capture(() => Host.Load(typeof(StartUp_Class_0).Assembly.Location));
+            Banner = Capture(() => Host.Load(typeof(StartUp).Assembly.Location));
         }
 
         internal static string Run(string command, string answers)
@@ -38,7 +38,7 @@ namespace AlviRio.Tests
         public void Loading_writes_the_banner_and_creates_the_licence_object()
         {
             Assert.StartsWith("\nLoaded version: AlviRio V", Plugin.Banner);
-            Assert.NotNull(StartUp_Class_1.License);
+            Assert.NotNull(StartUp.License);
         }
     }
 

@@ -89,7 +89,7 @@ namespace AlviRio
 
             // Run the license validator
 
-            var lic = StartUp_Class_1.License;
+            var lic = StartUp.License;
             var hitLic = false;
 
             var macc = 0;
@@ -354,7 +354,7 @@ namespace AlviRio
             PELREDEX_AutoCAD.Commons1.ThisEditor().WriteMessage("\nError:" + Msg);
             if (!logonly)
             {
-                MessageBox.Show(Msg, StartUp_Class_1.GetAssemblyInfo().ProductName);
+                MessageBox.Show(Msg, StartUp.GetAssemblyInfo().ProductName);
             }
         }
 

@@ -56,7 +56,7 @@ Public Class md_Commands_Glass
             MessageBox.Show(StringTable.GetText30(), StringTable.GetText31(), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Return
         End If
-        Dim ls As License = StartUp_Class_1.License
+        Dim ls As License = StartUp.License
         Dim quiet As Boolean = False
         Dim daysLeft As Integer = 0
         If ls.CheckLicenseOrTrial(quiet, daysLeft, False) <> LicenseActivatedLevel Then

@@ -7,7 +7,7 @@ namespace AlviRio
     /// <summary>
     /// Static state shared by all commands: the licence object created once at startup.
     /// </summary>
-    public class StartUp_Class_1
+    public partial class StartUp
     {
         #region import
 

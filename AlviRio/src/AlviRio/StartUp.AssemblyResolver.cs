@@ -13,21 +13,21 @@ namespace AlviRio
 {
     /// <summary>
     /// Entry point the CAD host calls when the add-in loads. The resolver is hooked before
-    /// StartUp_Class_1.Init runs, so any dependency that Init touches can already be found in the
+    /// Init runs, so any dependency that Init touches can already be found in the
     /// shared folders.
     /// </summary>
-    public class StartUp_Class_0 : Teigha.Runtime.IExtensionApplication
+    public partial class StartUp : Teigha.Runtime.IExtensionApplication
     {
         public void Initialize()
         {
             // Passing nulls makes Register fall back to the current AppDomain and this assembly.
             AssemblyResolver.Register(null, null);
-            StartUp_Class_1.Init();
+            Init();
         }
 
         public void Terminate()
         {
-            StartUp_Class_1.Shutdown();
+            Shutdown();
         }
     }
 
