@@ -92,7 +92,7 @@ namespace Support
             // LikeString with a pattern of one character only matches a path that is exactly that
             // single character. Substring then takes off one character, leaving an empty string.
             if (LikeOperator.LikeString(programFilesPath, Constants.vbNullChar, CompareMethod.Binary))
-                programFilesPath = programFilesPath.Substring(0, checked(programFilesPath.Length - Constants.vbNullChar.Length));
+                programFilesPath = programFilesPath.Substring(0, programFilesPath.Length - Constants.vbNullChar.Length);
 
             return programFilesPath;
         }
@@ -131,9 +131,8 @@ namespace Support
 
                 // Get ProgramData path: C:\ProgramData or C:\Documents and Settings\All Users\Application Data
                 var data_path = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData);
-                string appdata_path;
                 var prog_files_path = GetProgFilesPath();
-                appdata_path = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData);
+                var appdata_path = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData);
 
                 // Look in current assembly path... normal for plugins
                 var dllPath = System.IO.Path.Combine(exe_path, requested_name + ".dll");
@@ -152,7 +151,6 @@ namespace Support
                             // again. The reader closes it once the lines have been read.
                             var fline_fs = new System.IO.FileStream(folder_line_file, System.IO.FileMode.Open, System.IO.FileAccess.Read);
                             var dline_fsr = new System.IO.StreamReader(fline_fs);
-                            var fline_paths_lst = new System.Collections.Generic.List<string>();
                             while (!dline_fsr.EndOfStream)
                             {
                                 // Each line is lower-cased before substitution. Then "!" becomes
@@ -181,21 +179,16 @@ namespace Support
                                             break;
                                     }
                                 }
-                                catch (System.Exception ex)
+                                catch (System.Exception)
                                 {
-                                    ProjectData.SetProjectError(ex);
-                                    ProjectData.ClearProjectError();
                                 }
                             }
                             dline_fsr.Close();
                         }
-                        catch (System.Exception ex)
+                        catch (System.Exception)
                         {
                             // Any failure while reading the folder file is swallowed, and the
                             // fixed locations are still searched.
-                            ProjectData.SetProjectError(ex);
-                            var exx = ex;
-                            ProjectData.ClearProjectError();
                         }
                     }
                 }
