@@ -36,10 +36,8 @@ namespace AlviRio
         {
             // Get the total flag meta
             var promptStringOptions1 = new PromptStringOptions(message: "\nEnter meta data label attribute for SheetSet project custom meta that records total sheets count (SHEET-TOTAL):");
-            {
-                promptStringOptions1.AllowSpaces = true;
-                promptStringOptions1.DefaultValue = My.MySettingsProperty.Settings.TotalSheets;
-            }
+            promptStringOptions1.AllowSpaces = true;
+            promptStringOptions1.DefaultValue = My.MySettingsProperty.Settings.TotalSheets;
 
             Editor editor = PELREDEX_AutoCAD.Commons1.ThisEditor();
 
@@ -100,8 +98,7 @@ namespace AlviRio
             if (string.Compare(licok, mykeyword, false) == 0)
 
             {
-                string sheetsetFilePath;
-                sheetsetFilePath = PELREDEX_AutoCAD.Commons2.GetAssociatedSheetSetPath(PELREDEX_AutoCAD.Commons1.ThisDatabase(), null);
+                var sheetsetFilePath = PELREDEX_AutoCAD.Commons2.GetAssociatedSheetSetPath(PELREDEX_AutoCAD.Commons1.ThisDatabase(), null);
 
                 // Time to de-hard-code the sheetset, but use it if it exists
                 if (string.Compare(sheetsetFilePath, "error", false) != 0)
@@ -119,17 +116,15 @@ namespace AlviRio
                     {
                         editor.WriteMessage("\nSheetSet file in association with drawing file found: " + sheetsetFilePath);
                         var promptKeywordOptions1 = new PromptKeywordOptions(message: "\nSelect associated file?");
-                        {
-                            promptKeywordOptions1.AllowNone = true;
-                            promptKeywordOptions1.Keywords.Add("Yes");
-                            promptKeywordOptions1.AppendKeywordsToMessage = true;
-                        }
+                        promptKeywordOptions1.AllowNone = true;
+                        promptKeywordOptions1.Keywords.Add("Yes");
+                        promptKeywordOptions1.AppendKeywordsToMessage = true;
                         var _Result = editor.GetKeywords(promptKeywordOptions1);
                         if (_Result.Status == Bricscad.EditorInput.PromptStatus.OK)
                         {
                             // Answering Yes clears the associated path, which forces the file
                             // dialog. In effect, Yes means "pick another file".
-                            if (Operators.CompareString(_Result.StringResult, "Yes", false) == 0)
+                            if (_Result.StringResult == "Yes")
                             {
                                 sheetsetFilePath = "error";
                             }
@@ -148,13 +143,11 @@ namespace AlviRio
                 try
                 {
                     var openFileDialog = new OpenFileDialog();
-                    {
-                        openFileDialog.Filter = "Autodesk Sheet Set Files (*.dst)|*.dst";
-                        openFileDialog.FilterIndex = 0;
-                        openFileDialog.Title = "Pick Sheet Set File to Renumber";
-                        openFileDialog.RestoreDirectory = true;
-                        openFileDialog.Multiselect = false;
-                    }
+                    openFileDialog.Filter = "Autodesk Sheet Set Files (*.dst)|*.dst";
+                    openFileDialog.FilterIndex = 0;
+                    openFileDialog.Title = "Pick Sheet Set File to Renumber";
+                    openFileDialog.RestoreDirectory = true;
+                    openFileDialog.Multiselect = false;
                     // Short-circuit: when a path is already known the dialog is never shown.
                     // Otherwise, cancelling the dialog skips all processing and saving.
                     if (string.Compare(sheetsetFilePath, "error", false) != 0 || openFileDialog.ShowDialog() == DialogResult.OK)
@@ -171,9 +164,8 @@ namespace AlviRio
                         editor.WriteMessage(message: "Total sheets found: " + total_sheets.ToString());
                         editor.WriteMessage(message: "Processing total sheets meta:" + My.MySettingsProperty.Settings.TotalSheets);
                         var foundlabel = false;
-                        foreach (var _newTemp1 in sheetSet1.SheetSetCustomProps.Values)
+                        foreach (var atts in sheetSet1.SheetSetCustomProps.Values)
                         {
-                            var atts = _newTemp1;
                             // Uses LikeString on upper-cased text, so the stored label is a
                             // pattern. *, ? and # act as wildcards, and only the first matching
                             // property is updated.
@@ -199,21 +191,20 @@ namespace AlviRio
                             // Numbering follows the enumeration order of AllItems, counting only
                             // Sheet entries. For example, with items subset, sheet, sheet, the
                             // sheets get 1 and 2.
-                            foreach (var item in ((Dictionary<string, object>)sheetSet1.AllItems).Values)
+                            foreach (var item in sheetSet1.AllItems.Values)
                             {
                                 var this_sheet = item as AutoCAD_SheetSet.Sheet;
                                 if (this_sheet != null)
                                 {
-                                    sheet_renumbered = (checked(sheet_renumbered + 1));
+                                    sheet_renumbered++;
 
                                     editor.WriteMessage("Processing sheet title: " + this_sheet.Title + "...\n");
                                     // foundlabel is reused for each sheet, so it must be reset
                                     // here. Otherwise one match would hide a miss on a later
                                     // sheet.
                                     foundlabel = false;
-                                    foreach (var _newTemp2 in this_sheet.SheetCustomProps.Values)
+                                    foreach (var atts in this_sheet.SheetCustomProps.Values)
                                     {
-                                        var atts = _newTemp2;
                                         if (Microsoft.VisualBasic.CompilerServices.LikeOperator.LikeString(atts.propName.ToUpper(), My.MySettingsProperty.Settings.SheetNumber.ToUpper(), Microsoft.VisualBasic.CompareMethod.Binary))
                                         {
                                             atts.propValue = sheet_renumbered.ToString();
@@ -235,7 +226,7 @@ namespace AlviRio
                                         // A label that names a built-in field makes that field
                                         // take the running number. For example, "sheet_number" on
                                         // the third sheet sets Number to "3".
-                                        switch (extract ?? "")
+                                        switch (extract)
                                         {
                                             case "SHEET-NUMBER":
                                             case "SHEET NUMBER":
@@ -316,13 +307,10 @@ namespace AlviRio
 
 
                 }
-                catch (System.Exception exe)
+                catch (System.Exception ex)
                 {
-                    ProjectData.SetProjectError(exe);
-                    System.Exception ex = exe;
                     editor.WriteMessage(message: "\nError");
                     MessageBoxShow(Msg: "Error:" + ex.Message);
-                    ProjectData.ClearProjectError();
                 }
             }
             else
