@@ -19,7 +19,7 @@ Public Class md_Commands_Glass
     ''' renumber command.
     ''' </summary>
     Private Shared LicenseActivatedLevel As String = StringTable.GetText27()
-    Shared writeLogFile As Boolean = True
+    Shared Testmode As Boolean = True
 
     <CommandMethod("JTBWPLUGINS", "SheetSetRenumberSetup", CommandFlags.Modal)> _
     Public Shared Sub cmdSheetSetRenumberSetup()
@@ -70,8 +70,8 @@ Public Class md_Commands_Glass
             If System.IO.File.Exists(ssfilename) = False Then
                 ed.WriteMessage(StringTable.GetText32() & ssfilename & StringTable.GetText33())
                 ssfilename = StringTable.GetText24()
-                If writeLogFile Then Exit Sub
-            ElseIf writeLogFile = False Then
+                If Testmode Then Exit Sub
+            ElseIf Testmode = False Then
                 ed.WriteMessage(StringTable.GetText34() & ssfilename)
                 Dim pko As New PromptKeywordOptions(StringTable.GetText35())
                 pko.AllowNone = True
