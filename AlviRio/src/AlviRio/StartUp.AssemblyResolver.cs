@@ -103,7 +103,7 @@ namespace Support
         /// </summary>
         private static System.Reflection.Assembly ResolveAssembly(object sender, System.ResolveEventArgs e)
         {
-            var lsd = exe_assembly.GetReferencedAssemblies();
+            var referenced_assemblies = exe_assembly.GetReferencedAssemblies();
 
             // Get DLL name ex: AcDbMgd
             var new_name_version_pos = e.Name.IndexOf(",");
