@@ -1,7 +1,5 @@
 using System;
-using System.Collections.Generic;
 using System.Runtime.CompilerServices;
-using Microsoft.VisualBasic.CompilerServices;
 using PELREDEX_AutoCAD;
 using Teigha.Runtime;
 using Bricscad.EditorInput;
